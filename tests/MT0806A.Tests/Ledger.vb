@@ -4,7 +4,7 @@
 
 Friend Module Ledger
 
-    Private ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "MT0806A.Tests")
+    Public ReadOnly Folder As String = Path.Combine(Path.GetTempPath(), "MT0806A.Tests")
 
     ''' <summary>An empty data set shaped like the data file; store master 1 本店, 2 駅前店.</summary>
     Public Function NewData() As DataSet
@@ -76,6 +76,13 @@ Friend Module Ledger
     ''' <summary>The printed Detail sections.</summary>
     Public Function Rows(ByVal doc As Document) As PageSection()
         Return doc.Pages.SelectMany(Function(p) p.Sections).Where(Function(s) s.Name = "Detail").ToArray()
+    End Function
+
+    ''' <summary>The PDF's text as pdftotext reads it.</summary>
+    Public Function PdfText(ByVal pdfPath As String) As String
+        Using p = Process.Start(New ProcessStartInfo("pdftotext", "-layout """ & pdfPath & """ -") With {.UseShellExecute = False, .RedirectStandardOutput = True})
+            Return p.StandardOutput.ReadToEnd()
+        End Using
     End Function
 
     Public Function Text(ByVal section As PageSection, ByVal name As String) As String
