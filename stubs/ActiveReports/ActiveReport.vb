@@ -148,7 +148,7 @@ Namespace DataDynamics.ActiveReports
         ''' <summary>Binds the section's controls, raises Format and places it when visible.</summary>
         Private Sub Print(ByVal s As Section, Optional ByVal fresh As Boolean = False)
             For Each c In s.Controls
-                If c.DataField <> "" AndAlso Fields.ContainsKey(c.DataField) Then c.Text = FieldText(c.DataField)
+                If Fields.ContainsKey(c.DataField) Then c.Text = FieldText(c.DataField)
             Next
             s.OnFormat()
             If s.Visible Then Place(s, fresh)
