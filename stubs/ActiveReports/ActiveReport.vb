@@ -120,8 +120,8 @@ Namespace DataDynamics.ActiveReports
                     keys(k) = key
                 Next
                 If Not first Then PrintFooters(headers.Count - 1, broken, footers)
+                mRepeat.RemoveAll(Function(h) headers.IndexOf(h) >= broken)
                 For k = broken To headers.Count - 1
-                    mRepeat.Remove(headers(k))
                     Print(headers(k), True)
                     If headers(k).RepeatStyle = RepeatStyle.OnPage Then mRepeat.Add(headers(k))
                 Next
