@@ -2,7 +2,6 @@
 ' unbound reports. It loads the embedded layout, fetches records through FetchData, prints group
 ' headers, Detail and group footers onto pages and fills the page-count text boxes.
 Imports System.Globalization
-Imports System.Reflection
 Imports DataDynamics.ActiveReports.Document
 
 Namespace DataDynamics.ActiveReports
