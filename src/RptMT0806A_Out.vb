@@ -321,7 +321,7 @@ Public Class RptMT0806A_Out
     ''' <param name="sender"></param>
     ''' <param name="e"></param>
     ''' <remarks></remarks>
-    Private Sub RptMT0806AA_Out_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
+    Private Sub RptMT0806A_Out_DataInitialize(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.DataInitialize
 
         ''最終ページ演算用（総ページ数）
         If (gintIniTotalPage = 1) Then
@@ -425,7 +425,7 @@ Public Class RptMT0806A_Out
     ''' <param name="sender"></param>
     ''' <param name="eArgs"></param>
     ''' <remarks></remarks>
-    Private Sub RptMT0806AA_Out2_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
+    Private Sub RptMT0806A_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
 
         Dim mintColCount As Integer
 
