@@ -427,13 +427,6 @@ Public Class RptMT0806A_Out
     ''' <remarks></remarks>
     Private Sub RptMT0806A_Out_FetchData(ByVal sender As Object, ByVal eArgs As DataDynamics.ActiveReports.ActiveReport.FetchEventArgs) Handles MyBase.FetchData
 
-        Dim mintColCount As Integer
-
-
-        mintColCount = gdtbMain.Columns.Count
-        Dim intCount As Integer = 0
-
-
         ''//種類チェック
         Select Case True
             ' Rows 0 to mintDitailMax - 1 are fetched in order. Once mintI reaches the count
@@ -730,7 +723,6 @@ Public Class RptMT0806A_Out
     ''' <remarks></remarks>
     Private Sub sub検索条件設定処理()
         Dim mintKensakuCount As Integer = 0
-        Dim mintItemCount As Integer = 0
         ' Slot 0 is never filled. Checked items are packed from index 1 in item order, so a slot
         ' number equals the item number only while every earlier item is checked.
         Dim udtFromTo(0) As FromToData
