@@ -14,7 +14,7 @@ Public Class RptMT0806A_Out
     ''' Shading counter for alternating rows. It is reset in DataInitialize, on type 0 rows, on type
     ''' 2 rows when gblnItem is set, and in the group footer.
     ''' </summary>
-    Private i As Integer = 1
+    Private mintColorCount As Integer = 1
 
     Private mintGyo As Integer ''// 行数セット用
     Private mintDataMax As Integer  ''// データ件数格納
@@ -397,7 +397,7 @@ Public Class RptMT0806A_Out
         End If
 
         '// 変数を初期化
-        i = 0
+        mintColorCount = 0
         ' The footer sums are cleared by GrpFTS_Format, not here.
         mintPage = 0
         mintGyo = 0
@@ -645,17 +645,17 @@ Public Class RptMT0806A_Out
             Select Case intKUBN
                 Case 0
                     Detail.BackColor = Color.WhiteSmoke
-                    i = 0
+                    mintColorCount = 0
                 Case 1
-                    If i Mod 2 = 0 Then
+                    If mintColorCount Mod 2 = 0 Then
                         Detail.BackColor = Color.White
                     Else
                         Detail.BackColor = Color.WhiteSmoke
                     End If
-                    i = i + 1
+                    mintColorCount = mintColorCount + 1
                 Case 2
                     Detail.BackColor = Color.Gainsboro
-                    i = 0
+                    mintColorCount = 0
             End Select
         Else
             ' Without gblnItem, slip total rows alternate instead, restarting from white after
@@ -663,15 +663,15 @@ Public Class RptMT0806A_Out
             Select Case intKUBN
                 Case 0
                     Detail.BackColor = Color.WhiteSmoke
-                    i = 0
+                    mintColorCount = 0
                 Case 1
                 Case 2
-                    If i Mod 2 = 0 Then
+                    If mintColorCount Mod 2 = 0 Then
                         Detail.BackColor = Color.White
                     Else
                         Detail.BackColor = Color.WhiteSmoke
                     End If
-                    i = i + 1
+                    mintColorCount = mintColorCount + 1
             End Select
         End If
 
@@ -982,6 +982,6 @@ Public Class RptMT0806A_Out
         mdecSum_Tax = 0
         mdecSum_Sonota = 0
         mdecSum_Harai = 0
-        i = 0
+        mintColorCount = 0
     End Sub
 End Class
