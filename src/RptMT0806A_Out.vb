@@ -43,7 +43,7 @@ Public Class RptMT0806A_Out
     ''' This is set in FetchData and read by subChabgeColor during Detail.Format, so the color
     ''' follows the most recently fetched row.
     ''' </summary>
-    Private intKUBN As Integer
+    Private intTYPE As Integer
 
     Private mRow_Main As DataRow
 
@@ -464,8 +464,8 @@ Public Class RptMT0806A_Out
         ' slip total that feeds the subtotals and the balance. Every row shares the same Detail
         ' controls, so each case sets Visible on all of them; a control left out would keep the
         ' previous row's setting.
-        intKUBN = CInt(mRow_Main.Item("TYPE"))
-        Select Case intKUBN
+        intTYPE = CInt(mRow_Main.Item("TYPE"))
+        Select Case intTYPE
             Case 0    'フォーマットTYPE？
                 txtSDATE.Visible = False
                 txtDENP.Visible = False
@@ -642,7 +642,7 @@ Public Class RptMT0806A_Out
         ' each opening or slip total row, because those rows reset the counter. Slip totals print
         ' Gainsboro. For example, after a type 0 row the items print white, WhiteSmoke, white.
         If gblnItem Then
-            Select Case intKUBN
+            Select Case intTYPE
                 Case 0
                     Detail.BackColor = Color.WhiteSmoke
                     mintColorCount = 0
@@ -660,7 +660,7 @@ Public Class RptMT0806A_Out
         Else
             ' Without gblnItem, slip total rows alternate instead, restarting from white after
             ' each opening row.
-            Select Case intKUBN
+            Select Case intTYPE
                 Case 0
                     Detail.BackColor = Color.WhiteSmoke
                     mintColorCount = 0
