@@ -1,4 +1,4 @@
-' Jobs 8 and 10: the PDF export with its bookmarks, and the start's 印刷 button.
+' The PDF export with its bookmarks, and the start's 印刷 button.
 Imports DataDynamics.ActiveReports.Export.Pdf
 Imports PdfSharp.Pdf.IO
 

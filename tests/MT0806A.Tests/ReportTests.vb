@@ -1,4 +1,5 @@
-' Jobs 1-7 and 9 of the ledger report, each through the program's setup and a real RptMT0806A_Out.
+' The ledger report's rows, balance, subtotals, header, conditions, pages, shading and progress,
+' each through the program's setup and a real RptMT0806A_Out.
 Public Class ReportTests
 
     <Fact>
