@@ -19,7 +19,7 @@ Public Class PdfTests
         Dim pdf As New PdfExport
         pdf.Export(RunReport(), pdfPath)
 
-        Dim outlines = PdfReader.Open(pdfPath, PdfDocumentOpenMode.ReadOnly).Outlines
+        Dim outlines = PdfReader.Open(pdfPath, PdfDocumentOpenMode.Import).Outlines
         Assert.Equal({"(店舗：1)本店", "(店舗：2)駅前店"}, outlines.Select(Function(o) o.Title))
         Assert.Equal({"(仕入先：100)仕入先100", "(仕入先：200)仕入先200"}, outlines(1).Outlines.Select(Function(o) o.Title))
         Dim text = PdfText(pdfPath)
@@ -50,7 +50,7 @@ Public Class PdfTests
         End Try
 
         Dim pdfPath = Path.Combine(workDir, "MT0806A.pdf")
-        Assert.Equal("(店舗：2)駅前店", PdfReader.Open(pdfPath, PdfDocumentOpenMode.ReadOnly).Outlines(0).Title)
+        Assert.Equal("(店舗：2)駅前店", PdfReader.Open(pdfPath, PdfDocumentOpenMode.Import).Outlines(0).Title)
         Dim text = PdfText(pdfPath)
         Assert.Contains("基準日付", text)
         Assert.Contains("2024/02/29", text)
